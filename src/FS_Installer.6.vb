@@ -486,6 +486,9 @@ Partial Public Class FS_Installer
 
     Private Sub rbFS_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbFSX.Click, rbFS9.Click
 
+        ' Mono flips Checked before Click and raises no Click at startup: undo the flip, end startup.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then sender.Checked = Not sender.Checked : bStartup = False
+
         If Not bStartup Then
             ' sender is Object, so Checked is resolved at run time. The setup below runs only when
             ' the sender was not already checked, and this handler sets both buttons itself.

@@ -309,7 +309,7 @@ Partial Public Class FS_Installer
         CopyFile("halo.bmp", sFolder_Install, False)
         CopyFile("EULA.txt", sFolder_Install, False)
         CopyFiles("Update Checker", sFolder_Install & "\Update Checker", "", False)
-        CopyFile("config.dat", sFolder_Install & "\Update Checker", False)
+        CopyFile("Config.dat", sFolder_Install & "\Update Checker", False)
         CopyFiles("Mipmap Manager", sFolder_Install & "\Mipmap Manager", "", False)
         ProgressBar.IncProgressBar(1)
     End Sub
