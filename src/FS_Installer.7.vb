@@ -448,8 +448,9 @@ Partial Public Class FS_Installer
 
         sFolder_Install = tbPath_Install.Text
 
-        ' An empty install path makes the button do nothing, with no message.
-        If sFolder_Install <> "" Then
+        ' An empty install path makes the button do nothing, with no message; an incomplete archive
+        ' stops the install, after CheckFiles' message, before anything is written.
+        If sFolder_Install <> "" AndAlso CheckFiles() Then
             If Not (My.Computer.FileSystem.DirectoryExists(sFolder_Install)) Then
                 My.Computer.FileSystem.CreateDirectory(sFolder_Install)
             End If
@@ -471,6 +472,7 @@ Partial Public Class FS_Installer
                 sFolder_Main_Texture = sFolder_Main & "\texture"
                 sFolder_Landclass = sFolder_Install & "\" & AIRPORT & " Landclass"
                 sFolder_OptionalScenery = sFolder_Install & "\Optional Scenery"
+                sFolder_AC = tbPath_AC.Text
                 ' The backup folder is deleted at the end whether the install succeeded or was
                 ' rolled back.
                 sFolder_bak = sFolder_Install & "\" & AIRPORT & "Install_bak"

@@ -79,7 +79,7 @@ Partial Public Class FS_Installer
         Else
             ' Puts back traffic*.bgl files from the backed-up scenery folder, so earlier AI
             ' traffic survives the reinstall.
-            CopyFiles(sFolder_bak & "\scenery", sFolder_Main_Scenery, "traffic*.bgl", False)
+            CopyFiles(sFolder_bak & "\" & GetLastPathElement(sFolder_Main) & "\scenery", sFolder_Main_Scenery, "traffic*.bgl", False)
         End If
 
         ProgressBar.IncProgressBar(1)
@@ -139,7 +139,9 @@ Partial Public Class FS_Installer
 
         If OptionalItem(STATIC_AC_1, chkStaticAC_1.Checked) Then
             If OptionalItem(STATIC_AC_2, chkStaticAC_2.Checked) Then
-                OptionalItem(STATIC_AC_3, chkStaticAC_3.Checked)
+                If OptionalItem(STATIC_AC_3, chkStaticAC_3.Checked) Then
+                    OptionalItem(STATIC_AC_4, chkStaticAC_4.Checked)
+                End If
             End If
         End If
     End Sub
@@ -164,7 +166,7 @@ Partial Public Class FS_Installer
                         i = sScenery.IndexOf("*")
                         If i >= 0 Then
                             sScenery = sScenery.Substring(0, i) & "_" & sVer & sScenery.Substring(i + 1)
-                            If Not FileExists(sScenery, False) Then
+                            If Not FileExists(sFolder_Main_Scenery & "\" & sScenery, False) Then
                                 ' Cuts out the "_" plus sVer that was just inserted at position i.
                                 sScenery = sScenery.Substring(0, i) & sScenery.Substring(i + sVer.Length + 1)
                             End If
