@@ -59,13 +59,15 @@ Public Class ProgressBar
     End Sub
 
     ''' <summary>
-    ''' A value or maximum of -1 leaves that one as it is.
+    ''' A value or maximum of -1 leaves that one as it is. Under Mono a form just shown is painted
+    ''' only once its messages are pumped, hence DoEvents at each step.
     ''' </summary>
     Public Sub UpdateProgressBar(ByVal nValue As Integer, ByVal nMax As Integer, ByVal sText As String)
         If nMax <> -1 Then pbProgress.Maximum = nMax
         If nValue <> -1 Then pbProgress.Value = nValue
         lblStep.Text = sText
         Refresh()
+        Application.DoEvents()
     End Sub
 
     ''' <summary>
