@@ -123,6 +123,7 @@ Partial Public Class FS_Installer
         If My.Computer.FileSystem.FileExists("Contents.txt") Then
             Try
                 sr = My.Computer.FileSystem.OpenTextFileReader("Contents.txt", System.Text.Encoding.ASCII)
+                sEval = ""
 
                 Do While Not sr.EndOfStream
                     sEval = sr.ReadLine.Trim()
@@ -133,9 +134,11 @@ Partial Public Class FS_Installer
                     ElseIf sEval <> "" Then
                         If Not My.Computer.FileSystem.DirectoryExists(sEval) Then Exit Do
                     End If
+                    ' Cleared after each item found, so only a missing one, on the last line too, stays set.
+                    sEval = ""
                 Loop
 
-                If sr.EndOfStream Then
+                If sEval = "" Then
                     sEval = ""
                 Else
                     sEval = "One or more items, including """ & sEval & """ is missing from the installation archive."

@@ -9,22 +9,24 @@ Public Class InstallTests
     End Sub
 
     <Test> Public Sub NewFsxInstallCopiesTheAddonAndAddsItsSceneryLibraryEntry()
-        Start("FSX", "CZBB", "SCENERY_1 = Cars | obj_Cars*.bgl", "STATIC_AC_1 = Museum | sa_1.bgl", "STATIC_AC_2 = Helis | sa_2.bgl",
+        Start("FSX", "CZBB", "SCENERY_1 = Cars | obj_Cars*.bgl", "SCENERY_2 = People | obj_People*.bgl", "STATIC_AC_1 = Museum | sa_1.bgl", "STATIC_AC_2 = Helis | sa_2.bgl",
               "STATIC_AC_3 = Cessnas | sa_3.bgl", "STATIC_AC_4 = Jets | sa_4.bgl", "CUSTOM_AI_1 = GA", "AIRCRAFT = True")
         Pay.Add("FSX\CZBB\scenery\obj_Cars_FSX.bgl")
+        Pay.Add("FSX\CZBB\scenery\obj_People.bgl")
         Pay.Add("FSX\CZBB\scenery\sa_4.bgl")
         Pay.Add("AI\Aircraft\GA\Livery1\aircraft.cfg")
         Pay.Add("AI\Traffic Files\FSX\traffic_CZBB_GA_FSX.bgl")
         PickSim("FSX")
         Form.rbNew.PerformClick()
         Form.chkOptionalScenery_1.Checked = False
+        Form.chkOptionalScenery_2.Checked = False
         Form.chkStaticAC_4.Checked = False
         Form.chkInstallACs.Checked = True
         Install("Yes")
 
         StringAssert.StartsWith("Please confirm that CZBB (1.0) for FSX is to be installed", Answers.Texts(0))
         Assert.AreEqual("CZBB 1.0 for FSX has been installed succesfully. ", Answers.Texts.Last())
-        For Each sFile In {"CZBB\scenery\CVX_CZBB_Flatten.bgl", "CZBB\texture\a.dds", "CZBB\scenery\obj_Cars_FSX.bgl.xxx", "CZBB\scenery\sa_4.bgl.xxx",
+        For Each sFile In {"CZBB\scenery\CVX_CZBB_Flatten.bgl", "CZBB\texture\a.dds", "CZBB\scenery\obj_Cars_FSX.bgl.xxx", "CZBB\scenery\obj_People.bgl.xxx", "CZBB\scenery\sa_4.bgl.xxx",
                            "CZBB\scenery\comp_Default.bgl", "CZBB\scenery\traffic_CZBB_GA_FSX.bgl", "CZBB 1.0 User Manual.pdf", "EULA.txt", "Update Checker\Config.dat"}
             Assert.IsTrue(Installed(MAIN & sFile), sFile)
         Next
@@ -44,7 +46,7 @@ Public Class InstallTests
 
     <Test> Public Sub IncompleteArchiveStopsTheInstallBeforeAnythingIsWritten()
         Start("FSX", "CZBB")
-        Pay.Lines("Contents.txt", {"FSX\CZBB\scenery", "FSX\Landclass", "EULA.txt"})
+        Pay.Lines("Contents.txt", {"FSX\CZBB\scenery", "EULA.txt", "FSX\Landclass"})
         PickSim("FSX")
         Form.rbNew.PerformClick()
         Install()

@@ -62,6 +62,20 @@ Public Class SetupTests
         Assert.IsEmpty(Answers.Texts)
     End Sub
 
+    <Test> Public Sub UpdateAsksWhichOfSeveralCopies()
+        Start("FSX", "CZBB")
+        Pay.Add(Pay.FS & "\Addon Scenery\A\CZBB\scenery\CVX_CZBB_Flatten.bgl")
+        Pay.Add(Pay.FS & "\Addon Scenery\B\CZBB\scenery\CVX_CZBB_Flatten.bgl")
+        PickSim("FSX")
+        Answers.Queue("Yes")
+        Form.rbUpdate.PerformClick()
+
+        StringAssert.StartsWith("More than one instance of CZBB for FSX found in """ & Pay.FS & "\Addon Scenery"".  Do you wish to overwrite", Answers.Texts.Single())
+        Dim sChosen = Answers.Texts(0).Split(""""c)(3)
+        Assert.Contains(sChosen, {"A", "B"})
+        Assert.AreEqual(Pay.FS & "\Addon Scenery\" & sChosen, Form.tbPath_Install.Text)
+    End Sub
+
     <Test> Public Sub UpdateWithNothingInstalledIsReported()
         Start("FSX", "CZBB")
         PickSim("FSX")
