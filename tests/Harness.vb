@@ -53,7 +53,16 @@ Public Module Harness
 
     Public Sub ClearReg()
         For Each sKey In lKeys
-            Registry.CurrentUser.DeleteSubKeyTree("Software\Microsoft\" & sKey, False)
+            Dim sPath = "Software\Microsoft\" & sKey
+            Registry.CurrentUser.DeleteSubKeyTree(sPath, False)
+            ' The parents made for it go too, while empty.
+            Do
+                sPath = sPath.Substring(0, sPath.LastIndexOf("\"c))
+                Using k = Registry.CurrentUser.OpenSubKey(sPath)
+                    If sPath = "Software\Microsoft" OrElse k Is Nothing OrElse k.SubKeyCount + k.ValueCount > 0 Then Exit Do
+                End Using
+                Registry.CurrentUser.DeleteSubKey(sPath)
+            Loop
         Next
         lKeys.Clear()
     End Sub
