@@ -1,6 +1,5 @@
 ' Test helpers: a payload maker, registry keys under HKEY_CURRENT_USER, an answerer for message
 ' boxes, and the entry of the child process that runs the jobs which end the process.
-Imports System.Reflection
 
 Public Module Harness
 
