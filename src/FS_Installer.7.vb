@@ -99,9 +99,8 @@ Partial Public Class FS_Installer
 
             bInstalled_UT_FS9 = (GetRegItem("Ultimate Terrain - Canada & Alaska", "", False, True) <> "")
 
-            ' GetFiles throws if "Addon Scenery" does not exist under the simulator folder.
-            bInstalled_BCRoads = My.Computer.FileSystem.GetFiles(tbPath_FS.Text & "\Addon Scenery", FileIO.SearchOption.SearchAllSubDirectories, "BCARTERIAL1.BGL").Count > 0
-            bInstalled_EVI = My.Computer.FileSystem.GetFiles(tbPath_FS.Text & "\Addon Scenery", FileIO.SearchOption.SearchAllSubDirectories, "EVI04_VTP.bgl").Count > 0
+            bInstalled_BCRoads = FolderExists(tbPath_FS.Text & "\Addon Scenery", False) AndAlso My.Computer.FileSystem.GetFiles(tbPath_FS.Text & "\Addon Scenery", FileIO.SearchOption.SearchAllSubDirectories, "BCARTERIAL1.BGL").Count > 0
+            bInstalled_EVI = FolderExists(tbPath_FS.Text & "\Addon Scenery", False) AndAlso My.Computer.FileSystem.GetFiles(tbPath_FS.Text & "\Addon Scenery", FileIO.SearchOption.SearchAllSubDirectories, "EVI04_VTP.bgl").Count > 0
 
         Else
             bInstalled_UT_FSX = (GetRegItem("Ultimate Terrain X - Canada", "", False, True) <> "")

@@ -14,11 +14,11 @@ Public Class SetupTests
         Assert.IsTrue(Form.rbFS9.Checked And Not Form.rbFSX.Checked)
     End Sub
 
-    <Test> Public Sub FsxMissingFromTheRegistryIsReported()
+    <Test> Public Sub Fs9MissingFromTheRegistryIsReported()
         Start("FSX", "CZBB")
-        Form.rbFSX.PerformClick()
+        Form.rbFS9.PerformClick()
 
-        Assert.AreEqual({"The Installer was unable to find FSX."}, Answers.Texts)
+        Assert.AreEqual({"The Installer was unable to find FS9."}, Answers.Texts)
         Assert.AreEqual("", Form.tbPath_FS.Text)
     End Sub
 
