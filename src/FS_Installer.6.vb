@@ -610,7 +610,7 @@ Partial Public Class FS_Installer
 
         If tbPath_Install.Text <> "" Then
             ' The simulator folder itself and its scenery folders are refused as install targets.
-            If tbPath_Install.Text.Equals(sPath_FS, StringComparison.OrdinalIgnoreCase) Or tbPath_Install.Text.Equals(sPath_FS & "\AddonScenery", StringComparison.OrdinalIgnoreCase) Or tbPath_Install.Text.Equals(sPath_FS & "\Scenery", StringComparison.OrdinalIgnoreCase) Then
+            If tbPath_Install.Text.Equals(sPath_FS, StringComparison.OrdinalIgnoreCase) Or tbPath_Install.Text.Equals(sPath_FS & "\Addon Scenery", StringComparison.OrdinalIgnoreCase) Or tbPath_Install.Text.Equals(sPath_FS & "\Scenery", StringComparison.OrdinalIgnoreCase) Then
                 MsgBox("You may not install " & ADDON_NAME & " in this folder")
                 tbPath_Install.Text = ""
                 Exit Sub

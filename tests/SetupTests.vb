@@ -89,7 +89,7 @@ Public Class SetupTests
         Start("FSX", "CZBB")
         PickSim("FSX")
         Form.rbNew.PerformClick()
-        Form.tbPath_Install.Text = Pay.FS
+        Form.tbPath_Install.Text = Pay.FS & "\Addon Scenery"
         Leave(Form.tbPath_Install)
         Assert.AreEqual({"You may not install CZBB 1.0 in this folder"}, Answers.Texts)
         Assert.AreEqual("", Form.tbPath_Install.Text)
