@@ -62,11 +62,9 @@ Partial Public Class FS_Installer
         Dim sFolder As String
 
         If FolderExists(sFSAPath, False) Then
-            ' For FSX, the flags for FS9 add-ons are left as they were, and vice versa. Only the
-            ' current simulator's flags are refreshed.
-            For Each sFolder In sFSAPath
-                sFolder.StartsWith(sFSAPath & "\" & sFSAPath, StringComparison.OrdinalIgnoreCase)
-                Return True
+            ' A sub-folder whose name starts with the add-on's name counts as that add-on.
+            For Each sFolder In My.Computer.FileSystem.GetDirectories(sFSAPath)
+                If sFolder.StartsWith(sFSAPath & "\" & sAppName, StringComparison.OrdinalIgnoreCase) Then Return True
             Next
         End If
 

@@ -1,7 +1,8 @@
 ' Stand-in for the run-time's My.Computer.FileSystem, not part of the installer itself.
 ' Under Mono "\" is part of a file name: each member the installer calls turns "\" into
 ' IO.Path.DirectorySeparatorChar in the paths it is given and hands on to Microsoft.VisualBasic's
-' FileSystem; GetFiles and GetDirectories turn the separator back into "\" in what they return.
+' FileSystem; GetFiles and GetDirectories turn the separator back into "\" in what they return,
+' below the folder as the caller gave it.
 ' On .NET both turns change nothing.
 
 Namespace My
@@ -24,8 +25,14 @@ Namespace My
             Return sPath.Replace("\"c, IO.Path.DirectorySeparatorChar)
         End Function
 
-        Private Shared Function ToInstaller(ByVal asPaths As Collections.ObjectModel.ReadOnlyCollection(Of String)) As Collections.ObjectModel.ReadOnlyCollection(Of String)
-            Return New Collections.ObjectModel.ReadOnlyCollection(Of String)(asPaths.Select(Function(s) s.Replace(IO.Path.DirectorySeparatorChar, "\"c)).ToList())
+        Private Shared Function ToInstaller(ByVal sDirectory As String, ByVal asPaths As Collections.ObjectModel.ReadOnlyCollection(Of String)) As Collections.ObjectModel.ReadOnlyCollection(Of String)
+            Return New Collections.ObjectModel.ReadOnlyCollection(Of String)(asPaths.Select(Function(s) ToInstaller(sDirectory, s)).ToList())
+        End Function
+
+        ''' <summary>A path found below sDirectory begins with sDirectory as it was given, as on Windows.</summary>
+        Private Shared Function ToInstaller(ByVal sDirectory As String, ByVal sPath As String) As String
+            Dim sPrefix As String = If(sPath.StartsWith(ToSystem(sDirectory), StringComparison.Ordinal), sDirectory, "")
+            Return sPrefix & sPath.Substring(sPrefix.Length).Replace(IO.Path.DirectorySeparatorChar, "\"c)
         End Function
 
         Public Function FileExists(ByVal sFile As String) As Boolean
@@ -37,19 +44,19 @@ Namespace My
         End Function
 
         Public Function GetFiles(ByVal sDirectory As String) As Collections.ObjectModel.ReadOnlyCollection(Of String)
-            Return ToInstaller(FileIO.FileSystem.GetFiles(ToSystem(sDirectory)))
+            Return ToInstaller(sDirectory, FileIO.FileSystem.GetFiles(ToSystem(sDirectory)))
         End Function
 
         Public Function GetFiles(ByVal sDirectory As String, ByVal eSearch As FileIO.SearchOption, ByVal ParamArray asWildcards() As String) As Collections.ObjectModel.ReadOnlyCollection(Of String)
-            Return ToInstaller(FileIO.FileSystem.GetFiles(ToSystem(sDirectory), eSearch, asWildcards))
+            Return ToInstaller(sDirectory, FileIO.FileSystem.GetFiles(ToSystem(sDirectory), eSearch, asWildcards))
         End Function
 
         Public Function GetDirectories(ByVal sDirectory As String) As Collections.ObjectModel.ReadOnlyCollection(Of String)
-            Return ToInstaller(FileIO.FileSystem.GetDirectories(ToSystem(sDirectory)))
+            Return ToInstaller(sDirectory, FileIO.FileSystem.GetDirectories(ToSystem(sDirectory)))
         End Function
 
         Public Function GetDirectories(ByVal sDirectory As String, ByVal eSearch As FileIO.SearchOption, ByVal ParamArray asWildcards() As String) As Collections.ObjectModel.ReadOnlyCollection(Of String)
-            Return ToInstaller(FileIO.FileSystem.GetDirectories(ToSystem(sDirectory), eSearch, asWildcards))
+            Return ToInstaller(sDirectory, FileIO.FileSystem.GetDirectories(ToSystem(sDirectory), eSearch, asWildcards))
         End Function
 
         Public Sub CopyFile(ByVal sSource As String, ByVal sDestination As String, ByVal bOverwrite As Boolean)

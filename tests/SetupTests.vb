@@ -119,6 +119,22 @@ Public Class SetupTests
         Assert.IsFalse(Form.rbUT.Checked)
     End Sub
 
+    <Test> Public Sub VancouverPlusIsFoundByItsOwnFolderUnderFSAddon()
+        Start("FSX", "CZBB", "COMPATIBLE_WITH = Van+")
+        Directory.CreateDirectory(Pay.FS & "/FSAddon/VictoriaPlus")
+        PickSim("FSX")
+        Form.rbNew.PerformClick()
+        Answers.Queue("No")
+        Form.rbVanPlus.PerformClick()
+        StringAssert.StartsWith("Vancouver+ not found.", Answers.Texts.Single())
+
+        Directory.CreateDirectory(Pay.FS & "/FSAddon/VancouverPlus")
+        Form.rbNew.PerformClick()
+        Form.rbVanPlus.PerformClick()
+        Assert.AreEqual(1, Answers.Texts.Count)
+        Assert.IsTrue(Form.rbVanPlus.Checked)
+    End Sub
+
     <Test> Public Sub MultipleCompatibilityShowsCheckBoxes()
         Start("FSX", "CZBB")
         PickSim("FSX")
