@@ -49,8 +49,8 @@ Partial Public Class FS_Installer
             CopyFile(sFolder_Install & "\EULA.txt", sFolder_bak, False)
             CopyFolder(sFolder_Install & "\AI", sFolder_bak & "\AI", False)
 
-            'Delete files.
-            DeleteFolder(sFolder_Main, False)
+            'Delete files. A Victoria+ update keeps Victoria+'s own files in its folder.
+            If Not bUpdate_VicPlus Then DeleteFolder(sFolder_Main, False)
             DeleteFolder(sFolder_CompatibilityFiles, False)
             DeleteFolder(sFolder_Install & "\Landclass", False)
             DeleteFolder(sFolder_Landclass, False)
@@ -236,12 +236,15 @@ Partial Public Class FS_Installer
                 bActive = chkStaticAC_3.Checked
             ElseIf sFile_NoExt.StartsWith("obj_StaticAircraft", StringComparison.OrdinalIgnoreCase) Then
                 bActive = chkStaticAC_4.Checked
+            ElseIf bUpdate_VicPlus Then
+                ' In Victoria+'s folder, files that are not CYYJ's options are Victoria+'s: left as they are.
+                Continue For
             Else
                 bActive = True
             End If
 
             ' A file is renamed only when its state differs from the wanted one. Files not matched
-            ' above are always made active.
+            ' above are made active, except in Victoria+'s folder.
             If bActive And sFile.EndsWith(".xxx", StringComparison.OrdinalIgnoreCase) Then
                 RenameFile(GetFileFolder(sFile), sFile_NoExt & ".xxx", sFile_NoExt)
             ElseIf Not bActive And sFile.EndsWith(".bgl", StringComparison.OrdinalIgnoreCase) Then

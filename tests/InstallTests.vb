@@ -145,15 +145,18 @@ Public Class InstallTests
         StartCyyj()
         SetReg("Windows\CurrentVersion\Uninstall\VicPlusFSX_is1", "InstallLocation", Pay.FS & "\")
         Dim sVicPlus = Pay.FS & "\FSAddon\VictoriaPlus"
-        Pay.Add(sVicPlus & "\VicPlus Higher Priority\scenery\CVX_CYYJ_Flatten.bgl")
+        For Each sFile In {"CVX_CYYJ_Flatten.bgl", "other.bgl", "facility_CAP5.bgl"}
+            Pay.Add(sVicPlus & "\VicPlus Higher Priority\scenery\" & sFile)
+        Next
         PickSim("FSX")
         Form.rbUpdate_VicPlus.PerformClick()
         Assert.AreEqual(sVicPlus, Form.tbPath_Install.Text)
         Install("Yes")
 
         StringAssert.StartsWith("Vic+ for FSX has been updated to CYYJ 1.0.", Answers.Texts.Last())
-        Assert.IsTrue(File.Exists(Pay.Item(sVicPlus & "\VicPlus Higher Priority\scenery\Facility_CYWH.BGL")))
-        Assert.IsTrue(File.Exists(Pay.Item(sVicPlus & "\VicPlus Higher Priority\scenery\ADE_CYYJ_Custom.bgl")))
+        For Each sFile In {"Facility_CYWH.BGL", "ADE_CYYJ_Custom.bgl", "other.bgl", "facility_CAP5.bgl.xxx"}
+            Assert.IsTrue(File.Exists(Pay.Item(sVicPlus & "\VicPlus Higher Priority\scenery\" & sFile)), sFile)
+        Next
     End Sub
 
 End Class
