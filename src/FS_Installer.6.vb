@@ -567,6 +567,7 @@ Partial Public Class FS_Installer
             sFS = "FSX"
             sPath_FSX = tbPath_FS.Text
         End If
+        sPath_FS = tbPath_FS.Text
         If tbPath_FS.Text <> "" Then
             CheckFSFolder(sFS, True)
         End If

@@ -88,8 +88,12 @@ Public Class SetupTests
     <Test> Public Sub TypedInstallFolderIsChecked()
         Start("FSX", "CZBB")
         PickSim("FSX")
+        ' The simulator folder typed by hand is the one whose folders are refused.
+        Pay.Add("fsx\FSX.exe", "")
+        Form.tbPath_FS.Text = Pay.Item("fsx")
+        Leave(Form.tbPath_FS)
         Form.rbNew.PerformClick()
-        Form.tbPath_Install.Text = Pay.FS & "\Addon Scenery"
+        Form.tbPath_Install.Text = Pay.Item("fsx") & "\Addon Scenery"
         Leave(Form.tbPath_Install)
         Assert.AreEqual({"You may not install CZBB 1.0 in this folder"}, Answers.Texts)
         Assert.AreEqual("", Form.tbPath_Install.Text)
