@@ -562,15 +562,15 @@ Partial Public Class FS_Installer
         End If
         If rbFS9.Checked Then
             sFS = "FS9"
-            sPath_FS9 = tbPath_FS.Text
         Else
             sFS = "FSX"
-            sPath_FSX = tbPath_FS.Text
         End If
-        sPath_FS = tbPath_FS.Text
         If tbPath_FS.Text <> "" Then
             CheckFSFolder(sFS, True)
         End If
+        ' Kept only after the check, which clears a folder without the simulator's exe.
+        If rbFS9.Checked Then sPath_FS9 = tbPath_FS.Text Else sPath_FSX = tbPath_FS.Text
+        sPath_FS = tbPath_FS.Text
         CheckCurrentStatus()
     End Sub
 

@@ -30,6 +30,11 @@ Public Class SetupTests
 
         Assert.AreEqual({"The selected folder does not contain FSX.  Please select another folder"}, Answers.Texts)
         Assert.AreEqual("", Form.tbPath_FS.Text)
+
+        ' The cleared folder is not kept as the simulator's: no install folder follows from it.
+        Form.rbNew.PerformClick()
+        Assert.AreEqual("", Form.tbPath_Install.Text)
+        Assert.IsFalse(Form.btnInstall.Enabled)
     End Sub
 
     <Test> Public Sub NewInstallationGoesToAddonScenery()
