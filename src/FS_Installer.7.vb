@@ -448,10 +448,6 @@ Partial Public Class FS_Installer
         ' An empty install path makes the button do nothing, with no message; an incomplete archive
         ' stops the install, after CheckFiles' message, before anything is written.
         If sFolder_Install <> "" AndAlso CheckFiles() Then
-            If Not (My.Computer.FileSystem.DirectoryExists(sFolder_Install)) Then
-                My.Computer.FileSystem.CreateDirectory(sFolder_Install)
-            End If
-
             sMsg = ""
 
             Try
@@ -474,12 +470,15 @@ Partial Public Class FS_Installer
                 ' rolled back.
                 sFolder_bak = sFolder_Install & "\" & AIRPORT & "Install_bak"
 
+                If Not (My.Computer.FileSystem.DirectoryExists(sFolder_Install)) Then
+                    My.Computer.FileSystem.CreateDirectory(sFolder_Install)
+                End If
                 CheckPrivileges()
 
-                ' CheckPrivileges runs inside the Try, so a missing manual or a refused write
-                ' surfaces in the Catch blocks before any file is installed. bInProgress is
-                ' already True here, so an update that fails at this point still calls
-                ' RestorePrevious.
+                ' The install folder is made and CheckPrivileges runs inside the Try, so a folder
+                ' that cannot be made, a missing manual or a refused write surfaces in the Catch
+                ' blocks before any file is installed. bInProgress is already True here, so an
+                ' update that fails at this point still calls RestorePrevious.
                 If ConfirmInstall() Then
                     '//// Initial setup
 

@@ -107,6 +107,17 @@ Public Class InstallTests
         Assert.IsFalse(Directory.Exists(Pay.FS & "/" & MAIN.Replace("\"c, "/"c) & "CZBBInstall_bak"))
     End Sub
 
+    <Test> Public Sub InstallFolderThatCannotBeMadeIsReported()
+        Start("FSX", "CZBB")
+        PickSim("FSX")
+        Form.rbNew.PerformClick()
+        Form.tbPath_Install.Text = Pay.Item("EULA.txt") & "\CZBB"
+        Leave(Form.tbPath_Install)
+        Install()
+
+        StringAssert.StartsWith("Unable to access """ & Pay.Item("EULA.txt") & "\CZBB""", Answers.Texts.Single())
+    End Sub
+
     ''' <summary>CYYJ's lights, gates and jetways, its VFC traffic and its VIVA Base files.</summary>
     Private Sub StartCyyj()
         Start("FSX", "CYYJ")
