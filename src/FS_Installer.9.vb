@@ -71,11 +71,11 @@ Partial Public Class FS_Installer
                         iStart = i : iLastArea = Math.Max(iLastArea, CInt(Val(sLine.Substring(6))))
                     ElseIf sLine.TrimStart.StartsWith("Local", StringComparison.OrdinalIgnoreCase) Then
                         sTemp = GetStringValue(sLine, False)
-                        ' Prefix match against the entry as written or with the simulator folder
+                        ' Folder match against the entry as written or with the simulator folder
                         ' in front, so relative and absolute Local values both match. With
-                        ' bDelete, every entry starting with sLocal is removed, not just an exact
-                        ' one.
-                        If sTemp.StartsWith(sLocal, StringComparison.OrdinalIgnoreCase) OrElse (sFolder & "\" & sTemp).StartsWith(sLocal, StringComparison.OrdinalIgnoreCase) Then
+                        ' bDelete, every entry in sLocal or below it is removed, not just an exact
+                        ' one; a folder whose name only begins with sLocal's name is not.
+                        If (sTemp & "\").StartsWith(sLocal & "\", StringComparison.OrdinalIgnoreCase) OrElse (sFolder & "\" & sTemp & "\").StartsWith(sLocal & "\", StringComparison.OrdinalIgnoreCase) Then
                             If bDelete And iStart >= 0 Then
                                 iEnd = iStart + 1
                                 Do While iEnd < sScenery.Length AndAlso Not sScenery(iEnd).TrimStart.StartsWith(sArea, StringComparison.OrdinalIgnoreCase)

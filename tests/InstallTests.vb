@@ -78,7 +78,8 @@ Public Class InstallTests
         For Each sFile In {"CVX_CZBB_Flatten.bgl", "old.bgl", "traffic_CZBB_GA_FSX.bgl"}
             Pay.Add(Pay.FS & "\" & MAIN & "CZBB\scenery\" & sFile)
         Next
-        Pay.Lines(Pay.SceneryCfg, {"[Area.001]", "Title=CZBB 1.0", "Local=Addon Scenery\CZBB 1.0\CZBB", "Active=TRUE", "Required=FALSE", "Layer=1"})
+        Pay.Lines(Pay.SceneryCfg, {"[Area.001]", "Title=Other", "Local=Addon Scenery\CZBB 1.01\CZBB", "Active=TRUE", "Required=FALSE", "Layer=1", "",
+                                   "[Area.002]", "Title=CZBB 1.0", "Local=Addon Scenery\CZBB 1.0\CZBB", "Active=TRUE", "Required=FALSE", "Layer=2"})
         PickSim("FSX")
         Form.rbUpdate.PerformClick()
         Form.chkCustomAI_1.Checked = False
@@ -94,7 +95,9 @@ Public Class InstallTests
         Assert.IsTrue(Installed(MAIN & "CZBB\scenery\traffic_CZBB_GA_FSX.bgl"))
         Dim sCfg = File.ReadAllText(Pay.SceneryCfg)
         Assert.AreEqual(1, sCfg.Split({"Title=CZBB 1.0"}, StringSplitOptions.None).Length - 1)
-        StringAssert.Contains("[Area.001]" & vbCrLf & "Title=CZBB 1.0", sCfg)
+        StringAssert.Contains("[Area.002]" & vbCrLf & "Title=CZBB 1.0", sCfg)
+        ' An entry whose folder only begins with the same letters stays.
+        StringAssert.StartsWith("[Area.001]" & vbCrLf & "Title=Other" & vbCrLf & "Local=Addon Scenery\CZBB 1.01\CZBB", sCfg)
     End Sub
 
     <Test> Public Sub FailedUpdateRestoresThePreviousVersion()
