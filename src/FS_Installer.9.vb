@@ -301,11 +301,10 @@ Partial Public Class FS_Installer
     End Sub
 
     Friend Sub MoveFolder(ByRef sFolder_Source As String, ByVal sFolder_Dest As String)
-        Dim sPath As String, sFolder As String
+        Dim sPath As String
         If FolderExists(sFolder_Source, False) Then
-            sFolder = GetLastPathElement(sFolder_Source)
             For Each sPath In My.Computer.FileSystem.GetDirectories(sFolder_Source, FileIO.SearchOption.SearchTopLevelOnly)
-                My.Computer.FileSystem.MoveDirectory(sPath, sFolder_Dest & "\" & sFolder, True)
+                My.Computer.FileSystem.MoveDirectory(sPath, sFolder_Dest & "\" & GetLastPathElement(sPath), True)
             Next
             For Each sPath In My.Computer.FileSystem.GetFiles(sFolder_Source, FileIO.SearchOption.SearchTopLevelOnly)
                 MoveFile(sPath, sFolder_Dest)

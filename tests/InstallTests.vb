@@ -155,6 +155,18 @@ Public Class InstallTests
         Assert.IsTrue(File.Exists(Pay.Root & "/VIVA/scenery/alex_sam.bgl"))
     End Sub
 
+    <Test> Public Sub MoveFolderKeepsEachSubfolderApart()
+        Start("FSX", "CZBB")
+        For Each sFile In {"A\a.bgl", "B\b.bgl", "c.bgl"}
+            Pay.Add("From\" & sFile)
+        Next
+        Form.MoveFolder(Pay.Dir & "\From", Pay.Dir & "\To")
+
+        For Each sFile In {"A/a.bgl", "B/b.bgl", "c.bgl"}
+            Assert.IsTrue(File.Exists(Pay.Item("To/" & sFile)), sFile)
+        Next
+    End Sub
+
     <Test> Public Sub VictoriaPlusUpdateWritesIntoItsHigherPriorityFolder()
         StartCyyj()
         SetReg("Windows\CurrentVersion\Uninstall\VicPlusFSX_is1", "InstallLocation", Pay.FS & "\")
