@@ -438,7 +438,8 @@ Partial Public Class FS_Installer
             DeleteFolder(sFolder_Landclass, False)
             DeleteFolder(sFolder_CompatibilityFiles, False)
             DeleteFolder(sFolder_OptionalScenery, False)
-            DeleteFolder(tbPath_VIVA.Text, False)
+            ' The VIVA folder is the user's own: it is replaced only by a backup of it.
+            If FolderExists(sFolder_bak & "\VIVA Base", False) Then DeleteFolder(tbPath_VIVA.Text, False)
             DeleteFile(sFolder_Install & "\" & ADDON_NAME & " User Manual.pdf")
             DeleteFile(sFolder_Install & "\halo.bmp")
             DeleteFile(sFolder_Install & "\EULA.txt")

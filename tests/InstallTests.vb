@@ -167,6 +167,25 @@ Public Class InstallTests
         Next
     End Sub
 
+    <Test> Public Sub FailedUpdateOfAFolderWithoutCyyjLeavesTheVivaFolder()
+        StartCyyj()
+        Directory.Delete(Pay.Item("FSX\CYYJ\scenery"), True)
+        Pay.Lines("Contents.txt", {"EULA.txt"})
+        Pay.Add(Pay.Root & "\VIVA\scenery\user.bgl")
+        Directory.CreateDirectory(Pay.FS & "/Addon Scenery/Mine")
+        PickSim("FSX")
+        Form.rbUpdate.PerformClick()
+        Form.tbPath_Install.Text = Pay.FS & "\Addon Scenery\Mine"
+        Leave(Form.tbPath_Install)
+        Form.chkVIVA.Checked = True
+        Form.tbPath_VIVA.Text = Pay.Root & "\VIVA"
+        Leave(Form.tbPath_VIVA)
+        Install("Yes")
+
+        StringAssert.EndsWith("The previous version of CYYJ has been restored.", Answers.Texts.Last())
+        Assert.IsTrue(File.Exists(Pay.Root & "/VIVA/scenery/user.bgl"))
+    End Sub
+
     <Test> Public Sub VictoriaPlusUpdateWritesIntoItsHigherPriorityFolder()
         StartCyyj()
         SetReg("Windows\CurrentVersion\Uninstall\VicPlusFSX_is1", "InstallLocation", Pay.FS & "\")
