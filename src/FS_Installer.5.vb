@@ -109,7 +109,7 @@ Partial Public Class FS_Installer
             nY = lblCompatibility.Location.Y + SPACING_CHK
 
             chkUT.Text = IIf(rbFSX.Checked, "UTX - Canada", "UT - Can/Aka")
-            nX = rbUT.Width
+            nX = chkUT.Width
             If chkPNW.Visible Then
                 nX += (SPACING_CHK + chkPNW.Width)
             End If
@@ -321,7 +321,9 @@ Partial Public Class FS_Installer
 
                 Else
 
-                    ' Continues from the right edge of the last scenery box plus SPACING_CHK.
+                    ' Continues from the right edge of the last scenery box plus SPACING_CHK, or is
+                    ' centred when there is no scenery box.
+                    If nW_Scenery = 0 Then nX = (Me.ClientSize.Width - nW_StaticAC) \ 2
                     chkStaticAC_1.Location = New Point(nX, nY_Base)
                     nX += (chkStaticAC_1.Width + SPACING_CHK)
 
@@ -362,6 +364,9 @@ Partial Public Class FS_Installer
         lblAI_VFC_TNG.Visible = bCYYJ
         chkAI_VFC_TNG_152.Visible = bCYYJ
         chkAI_VFC_TNG_172.Visible = bCYYJ
+        chkInstallACs.Visible = AIRCRAFT And 1
+        tbPath_AC.Visible = AIRCRAFT And 1
+        btnPath_AC.Visible = AIRCRAFT And 1
 
         ' Unlike the optional scenery, the check state is reset on every call to match visibility.
         chkCustomAI_1.Checked = chkCustomAI_1.Visible
@@ -431,10 +436,6 @@ Partial Public Class FS_Installer
                 chkInstallACs.Location = New Point(chkInstallACs.Location.X, nY_Base)
                 tbPath_AC.Location = New Point(tbPath_AC.Location.X, nY_Base + tbPath_AC.Location.Y - nY)
                 btnPath_AC.Location = New Point(btnPath_AC.Location.X, nY_Base + btnPath_AC.Location.Y - nY)
-            Else
-                chkInstallACs.Visible = AIRCRAFT And 1
-                tbPath_AC.Visible = AIRCRAFT And 1
-                btnPath_AC.Visible = AIRCRAFT And 1
             End If
 
         End If

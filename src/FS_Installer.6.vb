@@ -269,7 +269,7 @@ Partial Public Class FS_Installer
                                     End If
 
                                     If MsgBox(sQ & spath & """?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                                        tbPath_Install.Text &= "\" & spath
+                                        tbPath_Install.Text &= spath
                                         cnt = 1
                                         Exit For
                                     End If
@@ -289,7 +289,7 @@ Partial Public Class FS_Installer
                         End If
                     ElseIf cnt > 1 Then
                         If MsgBox("How about """ & spath & """?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                            tbPath_Install.Text &= "\" & spath 'default
+                            tbPath_Install.Text &= spath 'default
                         Else
                             tbPath_Install.Text = ""
                         End If
@@ -382,7 +382,7 @@ Partial Public Class FS_Installer
         lblAirport.Enabled = enable
         rbNew.Enabled = enable
         rbUpdate.Enabled = enable
-        rbUpdate_VicPlus.Enabled = enable
+        rbUpdate_VicPlus.Enabled = enable And rbUpdate_VicPlus.Enabled
         enable = enable Or fUVP
         lblPath_FS.Enabled = enable
         btnPath_FS.Enabled = enable
@@ -634,6 +634,8 @@ Partial Public Class FS_Installer
                 ' or extend it to the copy chosen.
                 If rbFS9.Checked Then
                     sPath_Install_FS9 = CheckInstallFolder(TOPFOLDER, KEYFILE_FS9)
+                ElseIf rbUpdate_VicPlus.Checked Then
+                    sPath_VicPlus = CheckInstallFolder(TOPFOLDER_VICPLUS, KEYFILE_FSX)
                 ElseIf rbFSX.Checked Then
                     sPath_Install_FSX = CheckInstallFolder(TOPFOLDER, KEYFILE_FSX)
                 End If
@@ -645,6 +647,8 @@ Partial Public Class FS_Installer
         Else
             If rbFS9.Checked Then
                 sPath_Install_FS9 = ""
+            ElseIf rbUpdate_VicPlus.Checked Then
+                sPath_VicPlus = ""
             ElseIf rbFSX.Checked Then
                 sPath_Install_FSX = ""
             End If

@@ -415,7 +415,7 @@ Partial Public Class FS_Installer
 
             If rbAI_VFC_HTAI.Checked Then
                 If sCompatible <> "" Then
-                    sCurrNewText = sCurrNewText & "and "
+                    sCurrNewText = sCurrNewText & " and "
                 End If
 
                 sCurrNewText = sCurrNewText & "the HTAI Single-Prop Cessna package"
