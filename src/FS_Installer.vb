@@ -4,6 +4,7 @@ Imports System.ComponentModel
 Imports System.IO
 Imports Microsoft.Win32
 Imports System.IO.Compression
+Imports System.Environment
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class FS_Installer
@@ -11,6 +12,8 @@ Partial Public Class FS_Installer
 
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
+
+#Region "Form Controls"
 
     ''' <summary>
     ''' Each control is declared WithEvents. Assigning a new instance to one of these fields
@@ -98,6 +101,8 @@ Partial Public Class FS_Installer
     Friend WithEvents chkStaticAC_1 As System.Windows.Forms.CheckBox
     Friend WithEvents chkOptionalScenery_6 As System.Windows.Forms.CheckBox
     Friend WithEvents chkOptionalScenery_5 As System.Windows.Forms.CheckBox
+
+#End Region
 
 #Region " Constants & Classes "
 
