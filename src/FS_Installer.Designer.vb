@@ -30,10 +30,10 @@ Partial Public Class FS_Installer
         Me.rbUpdate = New System.Windows.Forms.RadioButton
         Me.rbNew = New System.Windows.Forms.RadioButton
         Me.Label2 = New System.Windows.Forms.Label
-        Me.GroupBox2 = New System.Windows.Forms.GroupBox
+        Me.gbFS_Version = New System.Windows.Forms.GroupBox
         Me.rbFSX = New System.Windows.Forms.RadioButton
         Me.rbFS9 = New System.Windows.Forms.RadioButton
-        Me.Label1 = New System.Windows.Forms.Label
+        Me.lblFS_Version = New System.Windows.Forms.Label
         Me.lblCompatibility = New System.Windows.Forms.Label
         Me.btnPath_Install = New System.Windows.Forms.Button
         Me.btnPath_FS = New System.Windows.Forms.Button
@@ -91,7 +91,7 @@ Partial Public Class FS_Installer
         Me.gbCompatibility.SuspendLayout()
         Me.gbCompatibility_Addons.SuspendLayout()
         Me.gbMode.SuspendLayout()
-        Me.GroupBox2.SuspendLayout()
+        Me.gbFS_Version.SuspendLayout()
         Me.gbAI_VFC_Models.SuspendLayout()
         Me.gbVIVA_Version.SuspendLayout()
         Me.gbLights.SuspendLayout()
@@ -342,15 +342,15 @@ Partial Public Class FS_Installer
         Me.Label2.Size = New System.Drawing.Size(0, 13)
         Me.Label2.TabIndex = 229
         '
-        'GroupBox2
+        'gbFS_Version
         '
-        Me.GroupBox2.Controls.Add(Me.rbFSX)
-        Me.GroupBox2.Controls.Add(Me.rbFS9)
-        Me.GroupBox2.Location = New System.Drawing.Point(393, 5)
-        Me.GroupBox2.Name = "GroupBox2"
-        Me.GroupBox2.Size = New System.Drawing.Size(110, 34)
-        Me.GroupBox2.TabIndex = 227
-        Me.GroupBox2.TabStop = False
+        Me.gbFS_Version.Controls.Add(Me.rbFSX)
+        Me.gbFS_Version.Controls.Add(Me.rbFS9)
+        Me.gbFS_Version.Location = New System.Drawing.Point(393, 5)
+        Me.gbFS_Version.Name = "gbFS_Version"
+        Me.gbFS_Version.Size = New System.Drawing.Size(110, 34)
+        Me.gbFS_Version.TabIndex = 227
+        Me.gbFS_Version.TabStop = False
         '
         'rbFSX
         '
@@ -377,15 +377,15 @@ Partial Public Class FS_Installer
         Me.rbFS9.Text = "FS9"
         Me.rbFS9.UseVisualStyleBackColor = True
         '
-        'Label1
+        'lblFS_Version
         '
-        Me.Label1.AutoSize = True
-        Me.Label1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label1.Location = New System.Drawing.Point(251, 19)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(136, 13)
-        Me.Label1.TabIndex = 1
-        Me.Label1.Text = "FLIGHTSIM VERSION:"
+        Me.lblFS_Version.AutoSize = True
+        Me.lblFS_Version.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblFS_Version.Location = New System.Drawing.Point(251, 19)
+        Me.lblFS_Version.Name = "lblFS_Version"
+        Me.lblFS_Version.Size = New System.Drawing.Size(136, 13)
+        Me.lblFS_Version.TabIndex = 1
+        Me.lblFS_Version.Text = "FLIGHTSIM VERSION:"
         '
         'lblCompatibility
         '
@@ -994,8 +994,8 @@ Partial Public Class FS_Installer
         Me.Controls.Add(Me.chkDelTemp)
         Me.Controls.Add(Me.gbMode)
         Me.Controls.Add(Me.Label2)
-        Me.Controls.Add(Me.GroupBox2)
-        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.gbFS_Version)
+        Me.Controls.Add(Me.lblFS_Version)
         Me.Controls.Add(Me.lblCompatibility)
         Me.Controls.Add(Me.btnPath_Install)
         Me.Controls.Add(Me.btnPath_FS)
@@ -1012,8 +1012,8 @@ Partial Public Class FS_Installer
         Me.gbCompatibility_Addons.PerformLayout()
         Me.gbMode.ResumeLayout(False)
         Me.gbMode.PerformLayout()
-        Me.GroupBox2.ResumeLayout(False)
-        Me.GroupBox2.PerformLayout()
+        Me.gbFS_Version.ResumeLayout(False)
+        Me.gbFS_Version.PerformLayout()
         Me.gbAI_VFC_Models.ResumeLayout(False)
         Me.gbAI_VFC_Models.PerformLayout()
         Me.gbVIVA_Version.ResumeLayout(False)

@@ -123,7 +123,7 @@ Partial Public Class FS_Installer
         Dim spath As String
         Dim sAddon As String = ""
         Dim sAddonFolder As String
-        Dim sAddonCählt As String = ""
+        Dim sAddonFound As String = ""
 
         tbPath_Install.Text = sPath_Install
 
@@ -169,7 +169,7 @@ Partial Public Class FS_Installer
                                 Else
                                     sQ = "How about """
                                 End If
-                                btn = MsgBox(sQ & sAddonCählt.Substring(1) & """?", MsgBoxStyle.YesNoCancel)
+                                btn = MsgBox(sQ & sAddonFound.Substring(1) & """?", MsgBoxStyle.YesNoCancel)
                                 If btn = MsgBoxResult.Cancel Then
                                     cnt = -1
                                     Exit For
@@ -178,14 +178,14 @@ Partial Public Class FS_Installer
                                     Exit For
                                 End If
                             End If
-                            sAddonCählt = spath
+                            sAddonFound = spath
                         End If
                     Next spath
                 End If
                 ' Every earlier prompt was declined, so the last match found is the final
                 ' candidate.
                 If cnt > 1 Then
-                    If MsgBox("How about """ & sAddonCählt.Substring(1) & """?", MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then
+                    If MsgBox("How about """ & sAddonFound.Substring(1) & """?", MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then
                         cnt = -1
                     End If
                 End If
@@ -212,7 +212,7 @@ Partial Public Class FS_Installer
                     End If
                 Else
                     'Found
-                    tbPath_Install.Text = sAddonFolder & sAddonCählt
+                    tbPath_Install.Text = sAddonFolder & sAddonFound
                 End If
             ElseIf rbNew.Checked Then
                 If My.Computer.FileSystem.DirectoryExists(sAddonFolder & "\" & ADDON_NAME) Then
@@ -574,7 +574,7 @@ Partial Public Class FS_Installer
         CheckCurrentStatus()
     End Sub
 
-    Private Sub rbFor_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbUpdate.Click, rbNew.Click, rbUpdate_VicPlus.Click
+    Private Sub rbMode_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbUpdate.Click, rbNew.Click, rbUpdate_VicPlus.Click
         If sender.checked Then
             If rbFS9.Checked Then
                 ' Clearing the stored path is what makes CheckCurrentStatus rescan, because

@@ -207,7 +207,7 @@ Partial Public Class FS_Installer
 
     End Sub
 
-    Private Sub chkEVIs_Clicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbEVI.Click, chkEVI.Click
+    Private Sub chkEVI_Clicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbEVI.Click, chkEVI.Click
 
         If (sender.Checked And Not bInstalled_EVI) AndAlso SkipCompatibility("EVI Shorelines") Then
             sender.Checked = False

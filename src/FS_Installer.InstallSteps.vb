@@ -458,7 +458,7 @@ Partial Public Class FS_Installer
 #End Region
 
 #Region "Form Load/Screen Updates"
-    Private Sub Form_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseClick
+    Private Sub Form_MouseClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseClick
         Me.Focus()
     End Sub
     ''' <summary>

@@ -202,7 +202,7 @@ Partial Public Class FS_Installer
 
         If lblOptionalScenery.Visible Then
 
-            Dim bWrap As Boolean
+            Dim bOneRow As Boolean
             Dim nX As Integer
             Dim nW_Scenery As Integer
             Dim nW_StaticAC As Integer
@@ -269,15 +269,15 @@ Partial Public Class FS_Installer
                 End If
             End If
 
-            ' True means both groups fit on one row: they share a row when their combined width is
+            ' Both groups share one row when their combined width is
             ' under three quarters of the client width. For example, with a client width of 800
             ' the limit is 600, so 300 + 250 = 550 stays on one row.
-            bWrap = (nW_Scenery + nW_StaticAC) < (Me.ClientSize.Width * 0.75)
+            bOneRow = (nW_Scenery + nW_StaticAC) < (Me.ClientSize.Width * 0.75)
 
             ' Row width to centre on. It includes the static aircraft only when they share the
             ' row.
             nX = nW_Scenery
-            If bWrap Then
+            If bOneRow Then
                 nX += (SPACING_CHK + nW_StaticAC)
             End If
 
@@ -312,7 +312,7 @@ Partial Public Class FS_Installer
 
             If nW_StaticAC > 0 Then
 
-                If Not bWrap Then
+                If Not bOneRow Then
 
                     ' The static aircraft get their own centred row, one SPACING_RB lower.
                     nY_Base += SPACING_RB

@@ -38,10 +38,10 @@ Partial Public Class FS_Installer
     Friend WithEvents rbUpdate As System.Windows.Forms.RadioButton
     Friend WithEvents rbNew As System.Windows.Forms.RadioButton
     Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents gbFS_Version As System.Windows.Forms.GroupBox
     Friend WithEvents rbFSX As System.Windows.Forms.RadioButton
     Friend WithEvents rbFS9 As System.Windows.Forms.RadioButton
-    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lblFS_Version As System.Windows.Forms.Label
     Friend WithEvents lblCompatibility As System.Windows.Forms.Label
     Friend WithEvents btnPath_Install As System.Windows.Forms.Button
     Friend WithEvents btnPath_FS As System.Windows.Forms.Button
