@@ -134,13 +134,11 @@ Partial Public Class FS_Installer
                     ElseIf sEval <> "" Then
                         If Not My.Computer.FileSystem.DirectoryExists(sEval) Then Exit Do
                     End If
-                    ' Cleared after each item found, so only a missing one, on the last line too, stays set.
+                    ' Cleared after each item found, so only a missing one stays set.
                     sEval = ""
                 Loop
 
-                If sEval = "" Then
-                    sEval = ""
-                Else
+                If sEval <> "" Then
                     sEval = "One or more items, including """ & sEval & """ is missing from the installation archive."
                 End If
 
@@ -162,7 +160,7 @@ Partial Public Class FS_Installer
         Return sEval = ""
     End Function
 
-    Private Sub ConfigurePanel(ByVal bInitialize As Object)
+    Private Sub ConfigurePanel(ByVal bInitialize As Boolean)
         Dim nVPos As Integer, nTemp As Integer
 
         lblAirport.Text = ADDON_NAME
@@ -184,7 +182,7 @@ Partial Public Class FS_Installer
 
         ' Each section starts at the Y value returned by the one before it, so the order of these
         ' calls sets the order of the sections down the window.
-        nVPos = ConfigurePanel_OptionalScenery(CBool(bInitialize), gbCompatibility_Addons.Location.Y, 60)
+        nVPos = ConfigurePanel_OptionalScenery(bInitialize, gbCompatibility_Addons.Location.Y, 60)
 
         nVPos = ConfigurePanel_CustomAI(nVPos, 40)
 

@@ -2,16 +2,16 @@ Partial Public Class FS_Installer
     Inherits System.Windows.Forms.Form
 
     Private Function FindSceneryLibrary() As String
-        Dim Success As Boolean = False, iLoc As Integer, i As Integer, sFolder As String, sScenery() As String = Nothing
+        Dim iLoc As Integer, i As Integer
         Dim sEnd As String = ""
         ' The FS9 file is taken from the simulator folder without checking that it exists. ""
         ' means no usable path for the selected simulator.
         If rbFS9.Checked And sPath_FS9 <> "" Then
-            sEnd = sPath_FS9 & "\scenery.cfg" : sFolder = sPath_FS9
+            sEnd = sPath_FS9 & "\scenery.cfg"
         ElseIf rbFSX.Checked And sPath_FSX <> "" Then
             ' The fixed ProgramData folder is tried first, then folders cut from the three
             ' application data paths; after those the search returns "".
-            sFolder = sPath_FSX : sEnd = "C:\ProgramData\"
+            sEnd = "C:\ProgramData\"
             i = 0 : iLoc = 0
             Do
                 If i >= 1 Then
@@ -55,7 +55,7 @@ Partial Public Class FS_Installer
     Private Function SceneryLibrary(ByVal sLocal As String, ByVal bCreate As Boolean, ByVal sName As String, ByVal bDelete As Boolean, ByVal bEnable As Boolean) As Integer
         'return 0 if entry doesn't exist, 1 if entry exists or create/delete succeeded, -1 on error
         Const sArea As String = "[Area."
-        Dim Success As Boolean = False, iLastArea As Integer, iLastLayer As Integer, iStart As Integer, iEnd As Integer
+        Dim iLastArea As Integer, iLastLayer As Integer, iStart As Integer, iEnd As Integer
         Dim iLastStart As Integer, sLine As String, sTemp As String, sPath As String, sFolder As String, sScenery() As String = Nothing
         Dim i As Integer
         sPath = FindSceneryLibrary()
@@ -66,8 +66,7 @@ Partial Public Class FS_Installer
                 Do While i < sScenery.Length
                     sLine = sScenery(i).Trim
                     If sLine.TrimStart.StartsWith(sArea, StringComparison.OrdinalIgnoreCase) Then
-                        ' "[Area." is 6 characters, and Val stops at "]", so "[Area.012]" gives
-                        ' 12.
+                        ' "[Area." is 6 characters, and Val stops at "]", so "[Area.012]" gives 12.
                         iStart = i : iLastArea = Math.Max(iLastArea, CInt(Val(sLine.Substring(6))))
                     ElseIf sLine.TrimStart.StartsWith("Local", StringComparison.OrdinalIgnoreCase) Then
                         sTemp = GetStringValue(sLine, False)
@@ -115,7 +114,7 @@ Partial Public Class FS_Installer
                     ' The new area and layer are numbered one above the highest found, e.g.
                     ' highest area 12 gives "[Area.013]".
                     sTemp = vbCrLf & "[Area." & Format(iLastArea + 1, "#000") & "]" & vbCrLf & "Title=" & sName & vbCrLf & _
-                    "Local=" & sLocal & vbCrLf & "Active=" & IIf(bEnable, "TRUE", "FALSE").ToString & vbCrLf & "Required=FALSE" & vbCrLf & "Layer=" & (iLastLayer + 1).ToString & vbCrLf
+                    "Local=" & sLocal & vbCrLf & "Active=" & IIf(bEnable, "TRUE", "FALSE") & vbCrLf & "Required=FALSE" & vbCrLf & "Layer=" & (iLastLayer + 1) & vbCrLf
                     If WriteTextFile(sPath, sTemp, True) Then Return 1 Else Return -1
                 ElseIf bDelete And iLastStart >= 0 Then
                     iEnd = iLastStart
@@ -392,13 +391,11 @@ Partial Public Class FS_Installer
 
     Friend Function BackupFile(ByRef sPath As String) As Boolean
         'If sPath exists, copy it to *.bak
-        Dim sBak As String
         Try
             ' An empty path or a missing file also returns True; an existing .bak is overwritten.
             If sPath <> "" Then
                 If My.Computer.FileSystem.FileExists(sPath) Then
-                    sBak = sPath & ".bak"
-                    My.Computer.FileSystem.CopyFile(sPath, sBak, True)
+                    My.Computer.FileSystem.CopyFile(sPath, sPath & ".bak", True)
                 End If
             End If
             Return True

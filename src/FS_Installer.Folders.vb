@@ -100,15 +100,13 @@ Partial Public Class FS_Installer
     ' returns an empty string if top folder not found (not installed!)
     Private Function PathToKeyFileFolder(ByVal sPath As String, ByVal sKeyFile As String, ByVal sTopFolder As String) As String
         Dim iPos As Integer
-        Dim sFolder As String
 
         ' LastIndexOf takes the deepest match. Callers pass sTopFolder with a leading "\". For
         ' example "C:\FS\Addon Scenery\X\World\scenery\KEY01.bgl" with "KEY" and "\World" gives
         ' "C:\FS\Addon Scenery\X", with no trailing backslash.
         iPos = sPath.LastIndexOf(sTopFolder & "\scenery\" & sKeyFile, StringComparison.OrdinalIgnoreCase)
         If iPos >= 0 Then
-            sFolder = sPath.Substring(0, iPos)
-            Return sFolder
+            Return sPath.Substring(0, iPos)
         End If
 
         Return ""
@@ -148,7 +146,6 @@ Partial Public Class FS_Installer
                 ' cnt ends as -1 (cancelled), 0 (none found), 1 (one copy chosen) or above 1
                 ' (several copies and every prompt answered No).
                 cnt = 0
-                btn = 2
                 If My.Computer.FileSystem.DirectoryExists(sAddonFolder) Then
                     If sTopFolder <> "" Then
                         sTopFolder = "\" & sTopFolder
@@ -468,10 +465,6 @@ Partial Public Class FS_Installer
         ' Install/Exit
         '-----------------------------------------------
         btnInstall.Enabled = (fFS9 Or fFSX) And (rbNew.Checked Or My.Computer.FileSystem.DirectoryExists(tbPath_Install.Text)) And (rbCompatibility_Single.Checked Or chkUT.Checked Or chkPNW.Checked Or chkBCRoads.Checked Or chkEVI.Checked Or chkVanPlus.Checked Or chkVicPlus.Checked)
-        If btnInstall.Enabled Then
-            enable = enable
-        End If
-
         enable = sVer <> ""
         chkSL_Update.Enabled = enable And lblSL_Name.Text <> ""
 

@@ -27,9 +27,7 @@ Partial Public Class FS_Installer
 
             If tbPath_AC.Text <> "" Then
                 If Not My.Computer.FileSystem.DirectoryExists(tbPath_AC.Text) Then
-                    Dim vbResponse As MsgBoxResult = MsgBox("The specified aircraft folder does not exist.  Should it be created?", MsgBoxStyle.YesNo)
-
-                    If vbResponse = MsgBoxResult.Yes Then
+                    If MsgBox("The specified aircraft folder does not exist.  Should it be created?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                         Try
                             My.Computer.FileSystem.CreateDirectory(tbPath_AC.Text)
                         Catch ex As Exception
@@ -294,8 +292,6 @@ Partial Public Class FS_Installer
                     "  - to be updated"
             End If
 
-            pbMax = PB_COUNT_BASE
-            sCompatible = ""
             If rbCompatibility_Multiple.Checked Then
                 If chkUT.Checked Then
                     sCompatible = sCompatible & "     - " & chkUT.Text & ControlChars.NewLine

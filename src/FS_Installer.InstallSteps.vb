@@ -388,7 +388,6 @@ Partial Public Class FS_Installer
     End Sub
     Private Sub SaveAI(ByVal sCategory As String, ByVal bVFC_TNG As Boolean)
         Dim sFolder, sFolder_Dest, sTNG, sLiveries_Traffic, sType, sFile As String
-        Dim bMatch As Boolean
 
         sFolder = "AI\Aircraft\" & sCategory
         If FolderExists(sFolder, False) Then

@@ -41,8 +41,7 @@ Partial Public Class FS_Installer
         If gbCompatibility_Addons.Visible Then
 
             nY = rbDefault.Location.Y
-            ' IIf returns Object, hence the ToString.
-            rbUT.Text = IIf(rbFSX.Checked, "UTX - Canada", "UT - Can/Aka").ToString
+            rbUT.Text = IIf(rbFSX.Checked, "UTX - Canada", "UT - Can/Aka")
             ' Total row width is summed first so the group box can be sized before any button is
             ' placed. The terms must stay in step with the placement sequence below, and the
             ' trailing + 10 mirrors the left margin of 10.
@@ -364,9 +363,9 @@ Partial Public Class FS_Installer
         lblAI_VFC_TNG.Visible = bCYYJ
         chkAI_VFC_TNG_152.Visible = bCYYJ
         chkAI_VFC_TNG_172.Visible = bCYYJ
-        chkInstallACs.Visible = AIRCRAFT And 1
-        tbPath_AC.Visible = AIRCRAFT And 1
-        btnPath_AC.Visible = AIRCRAFT And 1
+        chkInstallACs.Visible = AIRCRAFT
+        tbPath_AC.Visible = AIRCRAFT
+        btnPath_AC.Visible = AIRCRAFT
 
         ' Unlike the optional scenery, the check state is reset on every call to match visibility.
         chkCustomAI_1.Checked = chkCustomAI_1.Visible
