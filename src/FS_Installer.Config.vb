@@ -69,7 +69,7 @@ Partial Public Class FS_Installer
             ' 2 + 1 - 1 = 6.
             PB_COUNT_BASE = 4 - CInt(CUSTOM_AI_1 <> "") - CInt(CUSTOM_AI_2 <> "") - CInt(CUSTOM_AI_3 <> "") + CInt(AIRCRAFT) - CInt(STATIC_AC_1 <> "") - CInt(STATIC_AC_2 <> "") - CInt(STATIC_AC_3 <> "") - CInt(STATIC_AC_4 <> "")
 
-            Text = AIRPORT & " Installer - Version 1.00"
+            Text = AIRPORT & " Installer - Version " & INSTALLER_VERSION
 
 
             ' And make the appropriate UI changes. First, set default check box state.

@@ -66,8 +66,8 @@ Partial Public Class FS_Installer
                 Do While i < sScenery.Length
                     sLine = sScenery(i).Trim
                     If sLine.TrimStart.StartsWith(sArea, StringComparison.OrdinalIgnoreCase) Then
-                        ' "[Area." is 6 characters, and Val stops at "]", so "[Area.012]" gives 12.
-                        iStart = i : iLastArea = Math.Max(iLastArea, CInt(Val(sLine.Substring(6))))
+                        ' Val stops at "]", so "[Area.012]" gives 12.
+                        iStart = i : iLastArea = Math.Max(iLastArea, CInt(Val(sLine.Substring(sArea.Length))))
                     ElseIf sLine.TrimStart.StartsWith("Local", StringComparison.OrdinalIgnoreCase) Then
                         sTemp = GetStringValue(sLine, False)
                         ' Folder match against the entry as written or with the simulator folder
@@ -113,7 +113,7 @@ Partial Public Class FS_Installer
                     If sLocal.StartsWith(sFolder) Then sLocal = sLocal.Substring(sFolder.Length + 1).TrimEnd
                     ' The new area and layer are numbered one above the highest found, e.g.
                     ' highest area 12 gives "[Area.013]".
-                    sTemp = vbCrLf & "[Area." & Format(iLastArea + 1, "#000") & "]" & vbCrLf & "Title=" & sName & vbCrLf & _
+                    sTemp = vbCrLf & sArea & Format(iLastArea + 1, "#000") & "]" & vbCrLf & "Title=" & sName & vbCrLf & _
                     "Local=" & sLocal & vbCrLf & "Active=" & IIf(bEnable, "TRUE", "FALSE") & vbCrLf & "Required=FALSE" & vbCrLf & "Layer=" & (iLastLayer + 1) & vbCrLf
                     If WriteTextFile(sPath, sTemp, True) Then Return 1 Else Return -1
                 ElseIf bDelete And iLastStart >= 0 Then
