@@ -4,7 +4,7 @@ Imports Microsoft.VisualBasic.FileIO
 Partial Public Class FS_Installer
     Inherits System.Windows.Forms.Form
 
-#Region "Compatibility Variables"
+#Region "Compatibility"
 
     Private Sub GetACFolder(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPath_AC.Click, tbPath_AC.LostFocus
         Dim sPath_AC_Def As String
@@ -217,7 +217,7 @@ Partial Public Class FS_Installer
 
 #End Region
 
-#Region "Installer Options Variables"
+#Region "Installer Options"
 
     Private Sub chkOptions_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbAI_VFC_HTAI.CheckedChanged, chkAI_VFC.CheckedChanged
         HandleEnables()
@@ -237,7 +237,7 @@ Partial Public Class FS_Installer
 
 #End Region
 
-#Region "Installation Variables"
+#Region "Installation"
 
     ''' <summary>
     ''' Probes write access by creating a scratch folder in the install folder, copying the user

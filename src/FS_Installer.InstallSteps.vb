@@ -456,7 +456,7 @@ Partial Public Class FS_Installer
     End Sub
 #End Region
 
-#Region "Form Load/Screen Updates"
+#Region "Form Events"
     Private Sub Form_MouseClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseClick
         Me.Focus()
     End Sub
